@@ -126,7 +126,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub txtMessage_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtMessage_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMessage.KeyPress
         If e.KeyChar = ChrW(Keys.Enter) Then
             Call SendMessage()
             ' [ENTER]キーによる終端記号（\r）の入力を無視する
@@ -220,6 +220,7 @@ Public Class frmMain
         ' The button text is the mode state: "Auto" means idle and "Stop" means running.
         If btnContStart.Text = "Auto" Then
             btnContStart.Text = "Stop"
+            Loc_ClientInterval = 0
             tmrAuto.Interval = 100
             tmrAuto.Enabled = True
             btnSend.Enabled = True
@@ -371,7 +372,7 @@ Public Class frmMain
         End If
         Loc_SystemCount = 0
         ' The interval is counted in ticks of 100 ms, so seconds times 10. For example, "3" gives
-        ' 30 ticks, or about 3 s. Loc_ClientInterval starts at 0, so the first tick after Auto
+        ' 30 ticks, or about 3 s. Auto sets Loc_ClientInterval to 0, so the first tick after Auto
         ' sends at once. A blank or non-numeric interval gives 0, which means a send on every
         ' tick.
         Loc_ClientInterval = CInt(Val(txtINTERVAL.Text)) * 10

@@ -1,0 +1,15 @@
+Namespace My
+    ''' <summary>Starts the program through the application framework with frmMain as its main form.</summary>
+    Partial Friend Class MyApplication
+        Public Sub New()
+            MyBase.New(Global.Microsoft.VisualBasic.ApplicationServices.AuthenticationMode.Windows)
+            Me.IsSingleInstance = False
+            Me.EnableVisualStyles = True
+            Me.ShutdownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterMainFormCloses
+        End Sub
+
+        Protected Overrides Sub OnCreateMainForm()
+            Me.MainForm = Global.TCPMODBUS.frmMain
+        End Sub
+    End Class
+End Namespace
