@@ -5,7 +5,7 @@ Module KSPCommon
     ''' <summary>The level frmMain passes for its errors; a line of this level is always written.</summary>
     Public Const G_MyLOGLevelAlways As Integer = 0
     ''' <summary>The command arguments from index 1, filled by KSPGetCommandLine.</summary>
-    Public JALDETRO_Cmd() As String = {""}
+    Public JALDETRO_Cmd() As String
 
     Private Loc_LogFolder As String
     Private Loc_LogMainName As String
