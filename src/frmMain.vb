@@ -61,16 +61,16 @@ Public Class frmMain
         s = Trim(txtRemoteHost.Text)
         p = Val(Trim(txtPortNo.Text))
 
-        ' TCPクライアントを生成し接続する
-        client = New TcpClient(s, p)
-
-        ' ネットワークストリームを取得する
-        ns = client.GetStream()
-
-        '送信するデータを取得する
-        txt = Trim(txtMessage.Text)
-
         Try
+            ' TCPクライアントを生成し接続する
+            client = New TcpClient(s, p)
+
+            ' ネットワークストリームを取得する
+            ns = client.GetStream()
+
+            '送信するデータを取得する
+            txt = Trim(txtMessage.Text)
+
             ' テキストをサーバーに送信する
             data = Encoding.UTF8.GetBytes(txt)
             ns.Write(data, 0, data.Length)
@@ -83,7 +83,7 @@ Public Class frmMain
         End Try
 
         ' TCPクライアントを閉じる
-        client.Close()
+        If client IsNot Nothing Then client.Close()
     End Sub
 
     Private Sub DoInitScreen()
@@ -502,7 +502,8 @@ Public Class frmMain
         Call DoDispTextClient("<TCP Client Open>")
 
         ' A connect failure is swallowed and leaves the flag at 0. Callers check the flag, not an
-        ' exception.
+        ' exception. DoTCPClientClose skips a client while the flag is 0, so the failed socket is
+        ' closed here.
         Try
             Loc_objTcpClient = New TcpClient()
             Loc_objTcpClient.Connect(Loc_TCPIPClientAdr, Loc_TCPClientPort)
@@ -511,7 +512,7 @@ Public Class frmMain
             tmrTCPClient.Interval = 100
             tmrTCPClient.Enabled = True
         Catch ex As Exception
-
+            If Loc_objTcpClient IsNot Nothing Then Loc_objTcpClient.Close()
         End Try
 
     End Sub

@@ -40,6 +40,13 @@ Public Class TcpClientTests
             f.btnSend.PerformClick()
             Assert.Equal(2, Lines(f.lstClient).Count(Function(s) s.Contains("<DoSendTCP1_Bin_Sub Err>")))
             Assert.True(f.btnSend.Enabled)
+            ' The failed connects leave no socket open behind them. Sockets let go by earlier
+            ' tests are collected first, so none of them closes while this counts.
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
+            Dim iFds As Integer = IO.Directory.GetFileSystemEntries("/proc/self/fd").Length
+            f.btnSend.PerformClick()
+            Assert.Equal(iFds, IO.Directory.GetFileSystemEntries("/proc/self/fd").Length)
         End Using
     End Sub
 
@@ -85,14 +92,18 @@ Public Class TcpClientTests
         Using f = ShowForm()
             Target(f, PortOf(peer))
             f.txtMessage.Text = "送信"
-            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-                .Invoke(f.txtMessage, {New KeyPressEventArgs(ChrW(Keys.Enter))})
+            Dim OnKeyPress = GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            OnKeyPress.Invoke(f.txtMessage, {New KeyPressEventArgs(ChrW(Keys.Enter))})
             Using c = Accept(peer)
                 Assert.Equal(Text.Encoding.UTF8.GetBytes("送信"), ReadAtLeast(c.GetStream, 6))
             End Using
             Assert.True(HasLine(f.lstClient, "SENT:送信"))
+            ' With nothing listening, Enter lists the error instead of throwing.
+            peer.Stop()
+            OnKeyPress.Invoke(f.txtMessage, {New KeyPressEventArgs(ChrW(Keys.Enter))})
+            Assert.Equal(2, f.lstClient.Items.Count)
+            Assert.DoesNotContain("SENT:", Lines(f.lstClient).Last)
         End Using
-        peer.Stop()
     End Sub
 
     <Fact>
