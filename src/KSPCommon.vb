@@ -5,19 +5,19 @@ Module KSPCommon
     ''' <summary>The level frmMain passes for its errors; a line of this level is always written.</summary>
     Public Const G_MyLOGLevelAlways As Integer = 0
     ''' <summary>The command arguments from index 1, filled by KSPGetCommandLine.</summary>
-    Public JALDETRO_Cmd() As String
+    Public G_CommandArgs() As String
 
     Private Loc_LogFolder As String
     Private Loc_LogMainName As String
     Private ReadOnly Loc_LogLock As New Object
 
-    ''' <summary>Puts the command arguments into JALDETRO_Cmd(1), (2), ... and returns their count.</summary>
+    ''' <summary>Puts the command arguments into G_CommandArgs(1), (2), ... and returns their count.</summary>
     Public Function KSPGetCommandLine() As Integer
         Dim sArgs() As String = Environment.GetCommandLineArgs()
         Dim i As Integer
-        ReDim JALDETRO_Cmd(sArgs.Length - 1)
+        ReDim G_CommandArgs(sArgs.Length - 1)
         For i = 1 To sArgs.Length - 1
-            JALDETRO_Cmd(i) = sArgs(i)
+            G_CommandArgs(i) = sArgs(i)
         Next
         Return (sArgs.Length - 1)
     End Function

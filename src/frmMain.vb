@@ -152,7 +152,7 @@ Public Class frmMain
         If iRC > 0 Then
             ' Passing "UDP" as the first command argument switches every send and listen path to
             ' UDP.
-            If JALDETRO_Cmd(1) = "UDP" Then
+            If G_CommandArgs(1) = "UDP" Then
                 G_TCP_UDP = 1
             End If
         End If
