@@ -24,7 +24,7 @@ Public Class frmMain
     ''' <summary>
     ''' Set to 1 while an accepted client is held. Only one client is held at a time.
     ''' </summary>
-    Private Loc_TcpListenConnnectFlag1 As Integer = 0
+    Private Loc_TcpListenConnectFlag1 As Integer = 0
     Private Loc_objTcpListener1 As TcpListener = Nothing
     Private Loc_objTcpListenClient1 As TcpClient = Nothing
     Private Loc_objNetworkStream1 As NetworkStream = Nothing
@@ -265,20 +265,20 @@ Public Class frmMain
             ' AcceptTcpClient is called only when Pending is true, so the UI thread never blocks
             ' waiting for a connection.
             If Loc_objTcpListener1.Pending = False Then
-                If Loc_TcpListenConnnectFlag1 = 0 Then
+                If Loc_TcpListenConnectFlag1 = 0 Then
                     Exit Sub
                 End If
             Else
                 ' すでに接続を受け付けているクライアントがいる場合は切断する
-                If Loc_TcpListenConnnectFlag1 = 1 Then
+                If Loc_TcpListenConnectFlag1 = 1 Then
                     Call TCPListenClient_Close1()
                 End If
                 Loc_objTcpListenClient1 = Loc_objTcpListener1.AcceptTcpClient
-                Loc_TcpListenConnnectFlag1 = 1
+                Loc_TcpListenConnectFlag1 = 1
             End If
             ' Once a client is connected, every 100 ms tick raises a read event, even when no data
             ' has arrived.
-            If Loc_TcpListenConnnectFlag1 = 1 Then
+            If Loc_TcpListenConnectFlag1 = 1 Then
                 If txtEventListen.Text = "" Then
                     txtEventListen.Text = C_EVENT1
                 End If
@@ -456,7 +456,7 @@ Public Class frmMain
     Private Sub TCPListen_Close1()
         ' The accepted client is closed before the listener is stopped. The flags are cleared even
         ' if Close throws.
-        If Loc_TcpListenConnnectFlag1 = 1 Then
+        If Loc_TcpListenConnectFlag1 = 1 Then
             Try
                 Loc_objTcpListenClient1.Close()
                 Loc_objTcpListenClient1 = Nothing
@@ -464,7 +464,7 @@ Public Class frmMain
             Catch ex As Exception
 
             End Try
-            Loc_TcpListenConnnectFlag1 = 0
+            Loc_TcpListenConnectFlag1 = 0
         End If
 
         If Loc_TcpListenerOpenFlag1 <> 0 Then
@@ -489,7 +489,7 @@ Public Class frmMain
         Catch ex As Exception
         End Try
         ' The flag is cleared even if Close throws, so the next accepted client replaces this one.
-        Loc_TcpListenConnnectFlag1 = 0
+        Loc_TcpListenConnectFlag1 = 0
     End Sub
 
     Private Sub DoTCPOpen1()
