@@ -34,7 +34,7 @@ Partial Class frmMain
         Me.lstListen = New System.Windows.Forms.ListBox
         Me.btnEnd = New System.Windows.Forms.Button
         Me.btnContStart = New System.Windows.Forms.Button
-        Me.lblHost = New System.Windows.Forms.Label
+        Me.lblInterval = New System.Windows.Forms.Label
         Me.txtINTERVAL = New System.Windows.Forms.TextBox
         Me.tmrListen = New System.Windows.Forms.Timer(Me.components)
         Me.txtEventListen = New System.Windows.Forms.TextBox
@@ -205,15 +205,15 @@ Partial Class frmMain
         Me.btnContStart.Text = "Auto"
         Me.btnContStart.UseVisualStyleBackColor = False
         '
-        'lblHost
+        'lblInterval
         '
-        Me.lblHost.AutoSize = True
-        Me.lblHost.ForeColor = System.Drawing.Color.White
-        Me.lblHost.Location = New System.Drawing.Point(218, 7)
-        Me.lblHost.Name = "lblHost"
-        Me.lblHost.Size = New System.Drawing.Size(69, 12)
-        Me.lblHost.TabIndex = 5
-        Me.lblHost.Text = "送信間隔(秒"
+        Me.lblInterval.AutoSize = True
+        Me.lblInterval.ForeColor = System.Drawing.Color.White
+        Me.lblInterval.Location = New System.Drawing.Point(218, 7)
+        Me.lblInterval.Name = "lblInterval"
+        Me.lblInterval.Size = New System.Drawing.Size(69, 12)
+        Me.lblInterval.TabIndex = 5
+        Me.lblInterval.Text = "送信間隔(秒"
         '
         'txtINTERVAL
         '
@@ -401,7 +401,7 @@ Partial Class frmMain
         Me.Controls.Add(Me.btnEnd)
         Me.Controls.Add(Me.pnlLISTEN)
         Me.Controls.Add(Me.txtPortNo)
-        Me.Controls.Add(Me.lblHost)
+        Me.Controls.Add(Me.lblInterval)
         Me.Controls.Add(Me.lstClient)
         Me.Controls.Add(Me.txtRemoteHost)
         Me.Controls.Add(Me.btnSend)
@@ -430,7 +430,7 @@ Partial Class frmMain
     Friend WithEvents txtPortNo2 As System.Windows.Forms.TextBox
     Friend WithEvents btnEnd As System.Windows.Forms.Button
     Friend WithEvents btnContStart As System.Windows.Forms.Button
-    Friend WithEvents lblHost As System.Windows.Forms.Label
+    Friend WithEvents lblInterval As System.Windows.Forms.Label
     Friend WithEvents txtINTERVAL As System.Windows.Forms.TextBox
     Friend WithEvents tmrListen As System.Windows.Forms.Timer
     Friend WithEvents txtEventListen As System.Windows.Forms.TextBox
