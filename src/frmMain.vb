@@ -99,8 +99,6 @@ Public Class frmMain
     End Sub
 
     Private Function DoGetScreen() As Integer
-        Dim iRC As Integer
-
         ' The trimmed text is written back so the boxes show exactly what is parsed.
         txtTRANSID.Text = txtTRANSID.Text.Trim
         txtPROTOCOLID.Text = txtPROTOCOLID.Text.Trim
@@ -539,8 +537,6 @@ Public Class frmMain
 
     Private Sub DoTCPClient_DataReceive()
         Dim sTemp As String = ""
-        Dim alphaBuff() As Byte  '文字列バイト分類用
-        Dim i As Integer
         Dim iSize As Integer
 
         If Loc_TCPClientOpenFlag = 0 Then
@@ -713,8 +709,6 @@ Public Class frmMain
 
     Public Sub DoDispListen_RcvData(ByVal sSndRcv As String)
         Dim sTitle As String
-        Dim iLen As Integer
-        Dim sAscii As String
         sTitle = "RCV"
         Call DoDispListen_SndRcvData(sTitle, sSndRcv)
 
@@ -764,8 +758,6 @@ Public Class frmMain
 
     Public Sub DoDispClient_SndData(ByVal sSndRcv As String)
         Dim sTitle As String
-        Dim iLen As Integer
-        Dim sAscii As String
         sTitle = "SND"
         Call DoDispClient_SndRcvData(sTitle, sSndRcv)
 
@@ -773,8 +765,6 @@ Public Class frmMain
 
     Public Sub DoDispClient_RcvData(ByVal sSndRcv As String)
         Dim sTitle As String
-        Dim iLen As Integer
-        Dim sAscii As String
         sTitle = "RCV"
         Call DoDispClient_SndRcvData(sTitle, sSndRcv)
 
