@@ -587,7 +587,6 @@ Public Class frmMain
     End Function
 
     Private Function DoSendTCPClient_Bin_Sub(ByVal buff As String) As Integer
-        Dim bytBuff() As Byte
         Dim iWait As Integer
         Dim iRtnCode As Integer = 0
 
@@ -619,7 +618,6 @@ Public Class frmMain
             If Loc_objNetStream Is Nothing Then
                 Loc_objNetStream = Loc_objTcpClient.GetStream()
             End If
-            bytBuff = System.Text.Encoding.Default.GetBytes(buff)
 
             If optDspHex.Checked = True Then
                 Call DoDispClient_SndData(buff)
