@@ -706,9 +706,7 @@ Public Class frmMain
     End Sub
 
     Public Sub DoDispListen_RcvData(ByVal sSndRcv As String)
-        Dim sTitle As String
-        sTitle = "RCV"
-        Call DoDispListen_SndRcvData(sTitle, sSndRcv)
+        Call DoDispListen_SndRcvData("RCV", sSndRcv)
 
     End Sub
 
@@ -755,16 +753,12 @@ Public Class frmMain
     End Sub
 
     Public Sub DoDispClient_SndData(ByVal sSndRcv As String)
-        Dim sTitle As String
-        sTitle = "SND"
-        Call DoDispClient_SndRcvData(sTitle, sSndRcv)
+        Call DoDispClient_SndRcvData("SND", sSndRcv)
 
     End Sub
 
     Public Sub DoDispClient_RcvData(ByVal sSndRcv As String)
-        Dim sTitle As String
-        sTitle = "RCV"
-        Call DoDispClient_SndRcvData(sTitle, sSndRcv)
+        Call DoDispClient_SndRcvData("RCV", sSndRcv)
 
     End Sub
 
